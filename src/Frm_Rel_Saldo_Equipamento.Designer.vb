@@ -427,6 +427,7 @@ Partial Class Frm_Rel_Saldo_Equipamento
         Me.Controls.Add(Me.Tsp_Barra_Opcoes)
         Me.Controls.Add(Me.StatusStrip1)
         Me.Name = "Frm_Rel_Saldo_Equipamento"
+        Me.KeyPreview = True
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Relatório de Saldos de Equipamentos"
         Me.StatusStrip1.ResumeLayout(False)

@@ -549,7 +549,6 @@ Public Module mod_Impressao
                                     'indica que o relatório foi preenchido
                                     Bl_Prenchimento = True
                                     'Preenchendo a tabela i + 1
-                                    cry_rpt.SetDataSource(rs_sub_tables(i))
                                     cry_rpt.Database.Tables(i + 1).SetDataSource(rs_sub_tables(i))
 
                                 End If

@@ -8,7 +8,8 @@ Public Module mod_Gerenciais
             ' bigint(1) are MySQL syntax.
             lsSQL = "CREATE TABLE " & pDataBase & ".ger_carga_transformador" & _
                         " (  `id_un_transformador` bigint(1) NOT NULL DEFAULT '0', `in_un_transformador` varchar(10)" & _
-                        " NOT NULL DEFAULT '', "
+                        " NOT NULL DEFAULT '', PRIMARY KEY (`id_un_transformador`))"
+            Clas_MySQL.Execute(lsSQL, True, True, 0)
 
         Catch ex As Exception
 

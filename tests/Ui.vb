@@ -1,0 +1,85 @@
+Imports System.Reflection
+Imports System.Globalization
+Imports System.Threading
+
+''' <summary>
+''' Drives the windows a job opens, as a user would: message boxes are read and closed, a save
+''' dialog gets a file name, a search dialog gets a choice. Every test's rows start from empty
+''' tables.
+''' </summary>
+Public Module Ui
+
+    Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+    ''' <summary>
+    ''' Runs Action while a timer answers each modal window; returns the texts of the message boxes
+    ''' that were shown.
+    ''' </summary>
+    Public Function Answer_Modals(ByVal Action As Action, Optional ByVal Save_Dialog As SaveFileDialog = Nothing, Optional ByVal Save_As As String = "", Optional ByVal Choose As Action(Of Form) = Nothing) As List(Of String)
+        Dim Messages As New List(Of String)
+        Dim Answerer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Answerer.Tick,
+            Sub()
+                For Each Open_Form As Form In Application.OpenForms.Cast(Of Form).ToList
+                    Select Case Open_Form.GetType.Name
+                        Case "MessageBoxForm"
+                            Messages.Add(Open_Form.GetType.GetField("msgbox_text", Hidden).GetValue(Open_Form))
+                            Open_Form.Close()
+                        Case "Frm_Pesquisa"
+                            If Choose IsNot Nothing Then Choose(Open_Form) Else Open_Form.Close()
+                        Case "DialogForm"
+                            Dim Dialog_Type As Type = GetType(FileDialog)
+                            CType(Dialog_Type.GetField("fileNameComboBox", Hidden).GetValue(Save_Dialog), ComboBox).Text = Save_As
+                            Dialog_Type.GetMethod("OnClickOpenSaveButton", Hidden).Invoke(Save_Dialog, {Nothing, EventArgs.Empty})
+                    End Select
+                Next
+            End Sub
+        Answerer.Start()
+        Try
+            Action()
+            Pump()
+        Finally
+            Answerer.Stop()
+            Answerer.Dispose()
+        End Try
+        Return Messages
+    End Function
+
+    ''' <summary>Lets the windows process their pending messages.</summary>
+    Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
+        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
+        Do While Now < Until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>The host's main window; the library's forms take it as owner.</summary>
+    Public Function New_Owner() As Form
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        Dim Owner As New Form With {.Text = "Host", .Icon = SystemIcons.Application}
+        Owner.Show()
+        Return Owner
+    End Function
+
+    ''' <summary>Empties the named tables and runs the statements that fill them.</summary>
+    Public Sub Data(ByVal Tables() As String, ByVal ParamArray Statements() As String)
+        For Each Statement As String In Tables.Select(Function(T) "DELETE FROM " & T).Concat(Statements)
+            Assert.True(Clas_MySQL.Execute(Statement, False, True, 0), Statement)
+        Next
+    End Sub
+
+    ''' <summary>The library's windows that are open now, of the given type.</summary>
+    Public Function Open_Forms(Of T As Form)() As List(Of T)
+        Return Application.OpenForms.OfType(Of T).ToList
+    End Function
+
+    ''' <summary>Closes every window left open, so each test starts alone.</summary>
+    Public Sub Close_All()
+        For Each Open_Form As Form In Application.OpenForms.Cast(Of Form).ToList
+            Open_Form.Close()
+        Next
+        Pump(100)
+    End Sub
+
+End Module
