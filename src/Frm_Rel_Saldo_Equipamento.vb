@@ -404,7 +404,7 @@ Public Class Frm_Rel_Saldo_Equipamento
                                 ' 1234.5. Under a culture that writes 1.5, the same steps give 15.
                                 ' This adds to instalacao_almox of the row with the same material
                                 ' and ODI sub-order.
-                                strSQL = "update tmp_saldo set instalacao_almox=instalacao_almox+" & Replace(Replace(CStr(qtdade_temp), ".", ""), ",", ".", , , CompareMethod.Binary) & ", sub_ordem_odd='" & Sql_Text(.Fields("subordem").Value) & "', " & _
+                                strSQL = "update tmp_saldo set instalacao_almox=instalacao_almox+" & Replace(Replace(CStr(qtdade_temp), ".", ""), ",", ".", , , CompareMethod.Binary) & ", sub_ordem_odi='" & Sql_Text(.Fields("subordem").Value) & "', " & _
                                     "fator_conversao=" & Replace(Replace(CStr(Fator_Conv), ".", ""), ",", ".", , , CompareMethod.Binary) & " where id_material_almox=" & .Fields("id_material").Value & " and sub_ordem_odi='" & Sql_Text(.Fields("subordem").Value) & "'"
                                 ' Execute leaves the affected-row count in Qtdade. Fewer than one
                                 ' means no row matched, and the quantity is inserted as a new row

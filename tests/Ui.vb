@@ -54,13 +54,37 @@ Public Module Ui
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Keys as the window system delivers them to the focused control: a key-down message for
+    ''' Key, then a character message for each character of Text.
+    ''' </summary>
+    Public Sub Keyboard(ByVal Target As Control, ByVal Key As Keys, Optional ByVal Text As String = "")
+        Dim Window_Procedure As MethodInfo = GetType(Control).GetMethod("WndProc", Hidden)
+        If Key <> Keys.None Then Window_Procedure.Invoke(Target, {Message.Create(Target.Handle, &H100, New IntPtr(Key), IntPtr.Zero)})
+        For Each Character As Char In Text
+            Window_Procedure.Invoke(Target, {Message.Create(Target.Handle, &H102, New IntPtr(AscW(Character)), IntPtr.Zero)})
+        Next
+        Pump(100)
+    End Sub
+
     ''' <summary>The host's main window; the library's forms take it as owner.</summary>
-    Public Function New_Owner() As Form
+    Public Function New_Owner() As Host
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
-        Dim Owner As New Form With {.Text = "Host", .Icon = SystemIcons.Application}
+        Dim Owner As New Host With {.Text = "Host", .Icon = SystemIcons.Application}
         Owner.Show()
         Return Owner
     End Function
+
+    Public Class Host
+        Inherits Form
+
+        Public ReadOnly Closed_Forms As New List(Of Form)
+
+        ''' <summary>The method the balance screen is told to call when it closes.</summary>
+        Public Sub Saldo_Fechado(ByVal Closed_Form As Form)
+            Closed_Forms.Add(Closed_Form)
+        End Sub
+    End Class
 
     ''' <summary>Empties the named tables and runs the statements that fill them.</summary>
     Public Sub Data(ByVal Tables() As String, ByVal ParamArray Statements() As String)
