@@ -20,12 +20,12 @@ Public Class Clas_MySQL
         If Show_Error Then MessageBox.Show("Erro: " & Error_Found.Message, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
-    ''' <summary>Opens Rs on the rows of Sql; Parameters fill its "?" marks in order.</summary>
-    Public Shared Function Query_Consult(ByVal Sql As String, ByRef Rs As ADODB.Recordset, ByVal Show_Error As Boolean, ByVal Log_Error As Boolean, ByVal ParamArray Parameters() As Object) As Boolean
+    ''' <summary>Runs Work on a connection of its own; False when it fails.</summary>
+    Private Shared Function Run(ByVal Sql As String, ByVal Show_Error As Boolean, ByVal Log_Error As Boolean, ByVal Work As Action(Of ADODB.Connection)) As Boolean
         Dim Connection As ADODB.Connection = Nothing
         Try
             Connection = Open_Connection()
-            Rs.Open(Sql, Connection, Parameters)
+            Work(Connection)
             Return True
         Catch ex As Exception
             Report_Error(Sql, ex, Show_Error, Log_Error)
@@ -35,19 +35,17 @@ Public Class Clas_MySQL
         End Try
     End Function
 
+    ''' <summary>Opens Rs on the rows of Sql; Parameters fill its "?" marks in order.</summary>
+    Public Shared Function Query_Consult(ByVal Sql As String, ByRef Rs As ADODB.Recordset, ByVal Show_Error As Boolean, ByVal Log_Error As Boolean, ByVal ParamArray Parameters() As Object) As Boolean
+        Dim Target As ADODB.Recordset = Rs
+        Return Run(Sql, Show_Error, Log_Error, Sub(Connection) Target.Open(Sql, Connection, Parameters))
+    End Function
+
     ''' <summary>Runs Sql; Rows_Matched counts the rows it found, also those it left unchanged.</summary>
     Public Shared Function Execute(ByVal Sql As String, ByVal Show_Error As Boolean, ByVal Log_Error As Boolean, ByRef Rows_Matched As Integer, ByVal ParamArray Parameters() As Object) As Boolean
-        Dim Connection As ADODB.Connection = Nothing
-        Try
-            Connection = Open_Connection()
-            Connection.Execute(Sql, Rows_Matched, Parameters)
-            Return True
-        Catch ex As Exception
-            Report_Error(Sql, ex, Show_Error, Log_Error)
-            Return False
-        Finally
-            If Connection IsNot Nothing Then Connection.Close()
-        End Try
+        Dim Rows As Integer = 0
+        Execute = Run(Sql, Show_Error, Log_Error, Sub(Connection) Connection.Execute(Sql, Rows, Parameters))
+        Rows_Matched = Rows
     End Function
 
     ''' <summary>The date as MySQL writes it, with the time when With_Time.</summary>

@@ -94,18 +94,10 @@ CREATE TABLE IF NOT EXISTS `alimentador` (
   `descricao` varchar(100) NOT NULL DEFAULT '',
   PRIMARY KEY (`id`)
 ) COMMENT='Cadastro de Alimentadores';
-CREATE TABLE IF NOT EXISTS `conjunto_eletrico` (
-  `id` bigint NOT NULL AUTO_INCREMENT,
-  `sigla` varchar(20) NOT NULL DEFAULT '',
-  `descricao` varchar(100) NOT NULL DEFAULT '',
-  PRIMARY KEY (`id`)
-) COMMENT='Cadastro de Conjuntos Elétricos';
-CREATE TABLE IF NOT EXISTS `un_transformador` (
-  `id` bigint NOT NULL AUTO_INCREMENT,
-  `sigla` varchar(20) NOT NULL DEFAULT '',
-  `descricao` varchar(100) NOT NULL DEFAULT '',
-  PRIMARY KEY (`id`)
-) COMMENT='Cadastro de Unidades Transformadoras';
+CREATE TABLE IF NOT EXISTS `conjunto_eletrico` LIKE `alimentador`;
+ALTER TABLE `conjunto_eletrico` COMMENT='Cadastro de Conjuntos Elétricos';
+CREATE TABLE IF NOT EXISTS `un_transformador` LIKE `alimentador`;
+ALTER TABLE `un_transformador` COMMENT='Cadastro de Unidades Transformadoras';
 
 USE `almox`;
 
