@@ -77,7 +77,7 @@ Public Class Frm_Relatorio
         With Me
             If Owner IsNot Nothing Then
                 If .Close_Form_Owner Then Owner.Close()
-                Owner.BringToFront()
+                If Not .Close_Form_Owner Then Owner.BringToFront()
             End If
             .Dispose()
         End With

@@ -206,7 +206,7 @@ Namespace CrystalDecisions.Windows.Forms
     ''' is a TabControl, as the viewer form expects.
     ''' </summary>
     Public Class CrystalReportViewer
-        Inherits System.Windows.Forms.Control
+        Inherits System.Windows.Forms.UserControl
 
         Private ReadOnly _Tabs As New System.Windows.Forms.TabControl With {.Dock = DockStyle.Fill}
         Private ReadOnly _Page As New System.Windows.Forms.Label With {.AutoSize = True, .Font = New Font(FontFamily.GenericMonospace, 10)}
@@ -229,7 +229,6 @@ Namespace CrystalDecisions.Windows.Forms
         Public Property ShowTextSearchButton As Boolean
         Public Property ShowZoomButton As Boolean
         Public Property ViewTimeSelectionFormula As String
-        Public Property BorderStyle As BorderStyle
 
         Public Sub New()
             Dim Holder As New Panel With {.Dock = DockStyle.Fill}
