@@ -13,7 +13,7 @@ Public Module Ui
 
     ''' <summary>
     ''' Runs Action while a timer answers each modal window; returns the texts of the message boxes
-    ''' that were shown.
+    ''' that were shown, and of any exception the windows' event handlers let through.
     ''' </summary>
     Public Function Answer_Modals(ByVal Action As Action, Optional ByVal Save_Dialog As SaveFileDialog = Nothing, Optional ByVal Save_As As String = "", Optional ByVal Choose As Action(Of Form) = Nothing) As List(Of String)
         Dim Messages As New List(Of String)
@@ -34,11 +34,14 @@ Public Module Ui
                     End Select
                 Next
             End Sub
+        Dim On_Exception As ThreadExceptionEventHandler = Sub(Sender, E) Messages.Add(E.Exception.ToString)
+        AddHandler Application.ThreadException, On_Exception
         Answerer.Start()
         Try
             Action()
             Pump()
         Finally
+            RemoveHandler Application.ThreadException, On_Exception
             Answerer.Stop()
             Answerer.Dispose()
         End Try
@@ -52,6 +55,21 @@ Public Module Ui
             Application.DoEvents()
             Thread.Sleep(10)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Presses Key as the message loop hands it on: to the focused control, which previews it,
+    ''' then gets it unless the preview handled it.
+    ''' </summary>
+    Public Sub Press_Key(ByVal Target As Form, ByVal Key As Keys)
+        Dim Focused As Control = Target
+        Do While Not Focused.Focused AndAlso Focused.ContainsFocus
+            Focused = Focused.Controls.Cast(Of Control).First(Function(Child) Child.ContainsFocus)
+        Loop
+        For Each Code As Integer In {&H100, &H101}
+            Dim Key_Message As Message = Message.Create(Focused.Handle, Code, New IntPtr(Key), IntPtr.Zero)
+            If Focused.PreProcessControlMessage(Key_Message) <> PreProcessControlState.MessageProcessed Then Focused.WindowTarget.OnMessage(Key_Message)
+        Next
     End Sub
 
     ''' <summary>The host's main window; the library's forms take it as owner.</summary>
