@@ -268,7 +268,7 @@ Public Class Report_Tests
         Dim Report As Frm_Relatorio = Shown_Viewer(Answer_Modals(Sub() Print_Prj(Owner, BD_Falcon, "pat", "`id` = 5", "pat_det", "id_pat")))
         Assert.Equal("Rel_Pat.rpt", Report.CryRpt.Name)
         Dim Text As String = Page_Text(Report)
-        Assert.True(Text.IndexOf("Pat cinco") < Text.IndexOf("Detalhe cinco"), Text)
+        Assert.InRange(Text.IndexOf("Pat cinco"), 0, Text.IndexOf("Detalhe cinco"))
         Assert.DoesNotContain("seis", Text)
     End Sub
 
@@ -279,7 +279,7 @@ Public Class Report_Tests
         Dim Report As Frm_Relatorio = Shown_Viewer(Answer_Modals(Sub() Print_Project(Owner, BD_Falcon, "pat", "`id` = 5", "pat_det")))
         Assert.Equal("Rel_Prj_Pat.rpt", Report.CryRpt.Name)
         Dim Text As String = Page_Text(Report)
-        Assert.True(Text.IndexOf("Pat cinco") >= 0 AndAlso Text.IndexOf("Pat cinco") < Text.IndexOf("Detalhe cinco"), Text)
+        Assert.InRange(Text.IndexOf("Pat cinco"), 0, Text.IndexOf("Detalhe cinco"))
         Assert.DoesNotContain("seis", Text)
     End Sub
 
