@@ -1,6 +1,3 @@
-Imports System.Configuration
-Imports System.Globalization
-
 ''' <summary>
 ''' Database access of the program. Each call opens its own connection, from the appSettings
 ''' entry "Connection", so calls from different threads share nothing. A statement that fails

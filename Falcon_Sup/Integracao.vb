@@ -1,5 +1,3 @@
-Imports System.Configuration
-
 ''' <summary>
 ''' Names of the program's databases, read from the host's config file (appSettings BD_Falcon,
 ''' BD_Vida and BD_Almox).

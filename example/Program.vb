@@ -1,6 +1,3 @@
-Imports System.Globalization
-Imports System.Threading
-
 ''' <summary>
 ''' Starts one job of the library, named by the first argument, with the main window as the owner
 ''' of its forms, and runs until that window is closed.

@@ -1,7 +1,6 @@
 ' Stand-in for Microsoft's ADO library (ADODB), which is COM and cannot be had here. Only the
 ' members the program calls exist; the database work is handed on to MySqlConnector. A recordset
 ' reads all its rows when it opens, so it can be closed while its rows are still handed on.
-Imports MySqlConnector
 
 Namespace ADODB
 

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Jobs 1-8: the equipment balance screen and its movements form.</summary>
 <Collection("ui")>
 Public Class Balance_Tests
@@ -50,7 +48,7 @@ Public Class Balance_Tests
     Private Shared Function Open_Pat(ByVal Owner As Host) As Frm_Rel_Saldo_Equipamento
         Dim Balance As Frm_Rel_Saldo_Equipamento = Open_Balance(Owner)
         Balance.Txt_Id_Pat.Focus()
-        Keyboard(Balance.Txt_Id_Pat, Keys.None, "1a")
+        Keyboard(Balance, Keys.None, "1a")
         Balance.lvSubordem.Focus()
         Pump()
         Return Balance
@@ -105,7 +103,7 @@ Public Class Balance_Tests
             End Sub
         Dim Balance As Frm_Rel_Saldo_Equipamento = Open_Balance(New_Owner())
         Balance.Txt_Id_Pat.Focus()
-        Answer_Modals(Sub() Keyboard(Balance.Txt_Id_Pat, Keys.F3), Choose:=Choose_First)
+        Answer_Modals(Sub() Keyboard(Balance, Keys.F3), Choose:=Choose_First)
         Assert.Equal({"00001 Obra Centro", "00002 Obra Norte"}, Listed)
         Assert.Equal("1", Balance.Txt_Id_Pat.Text)
         Assert.Equal("Obra Centro", Balance.Txt_Ds_Pat.Text)
@@ -177,9 +175,9 @@ Public Class Balance_Tests
         Dim Owner As Host = New_Owner()
         Dim Balance As Frm_Rel_Saldo_Equipamento = Open_Balance(Owner)
         Balance.Txt_Id_Pat.Focus()
-        Keyboard(Balance.Txt_Id_Pat, Keys.Enter)
+        Keyboard(Balance, Keys.Enter)
         Assert.Same(Balance.lvSubordem, Balance.ActiveControl)
-        Keyboard(Balance.ActiveControl, Keys.Escape)
+        Keyboard(Balance, Keys.Escape)
         Assert.True(Balance.IsDisposed)
 
         Balance = Open_Balance(Owner)

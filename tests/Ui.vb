@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Globalization
-Imports System.Threading
-
 ''' <summary>
 ''' Drives the windows a job opens, as a user would: message boxes are read and closed, a save
 ''' dialog gets a file name, a search dialog gets a choice. Every test's rows start from empty
@@ -13,7 +9,7 @@ Public Module Ui
 
     ''' <summary>
     ''' Runs Action while a timer answers each modal window; returns the texts of the message boxes
-    ''' that were shown.
+    ''' that were shown, and of any exception the windows' event handlers let through.
     ''' </summary>
     Public Function Answer_Modals(ByVal Action As Action, Optional ByVal Save_Dialog As SaveFileDialog = Nothing, Optional ByVal Save_As As String = "", Optional ByVal Choose As Action(Of Form) = Nothing) As List(Of String)
         Dim Messages As New List(Of String)
@@ -34,11 +30,14 @@ Public Module Ui
                     End Select
                 Next
             End Sub
+        Dim On_Exception As ThreadExceptionEventHandler = Sub(Sender, E) Messages.Add(E.Exception.ToString)
+        AddHandler Application.ThreadException, On_Exception
         Answerer.Start()
         Try
             Action()
             Pump()
         Finally
+            RemoveHandler Application.ThreadException, On_Exception
             Answerer.Stop()
             Answerer.Dispose()
         End Try
@@ -55,14 +54,19 @@ Public Module Ui
     End Sub
 
     ''' <summary>
-    ''' Keys as the window system delivers them to the focused control: a key-down message for
-    ''' Key, then a character message for each character of Text.
+    ''' Keys as the message loop hands them on to the focused control, which previews each one
+    ''' and gets it unless the preview handled it: Key down and up, then each character of Text.
     ''' </summary>
-    Public Sub Keyboard(ByVal Target As Control, ByVal Key As Keys, Optional ByVal Text As String = "")
-        Dim Window_Procedure As MethodInfo = GetType(Control).GetMethod("WndProc", Hidden)
-        If Key <> Keys.None Then Window_Procedure.Invoke(Target, {Message.Create(Target.Handle, &H100, New IntPtr(Key), IntPtr.Zero)})
-        For Each Character As Char In Text
-            Window_Procedure.Invoke(Target, {Message.Create(Target.Handle, &H102, New IntPtr(AscW(Character)), IntPtr.Zero)})
+    Public Sub Keyboard(ByVal Target As Form, ByVal Key As Keys, Optional ByVal Text As String = "")
+        Dim Focused As Control = Target
+        Do While Not Focused.Focused AndAlso Focused.ContainsFocus
+            Focused = Focused.Controls.Cast(Of Control).First(Function(Child) Child.ContainsFocus)
+        Loop
+        Dim Messages As New List(Of Message)
+        If Key <> Keys.None Then Messages.AddRange({Message.Create(Focused.Handle, &H100, New IntPtr(Key), IntPtr.Zero), Message.Create(Focused.Handle, &H101, New IntPtr(Key), IntPtr.Zero)})
+        Messages.AddRange(Text.Select(Function(Character) Message.Create(Focused.Handle, &H102, New IntPtr(AscW(Character)), IntPtr.Zero)))
+        For Each Key_Message As Message In Messages
+            If Focused.PreProcessControlMessage(Key_Message) <> PreProcessControlState.MessageProcessed Then Focused.WindowTarget.OnMessage(Key_Message)
         Next
         Pump(100)
     End Sub
