@@ -25,10 +25,11 @@ Public Class Clas_Objetos
     Public Shared Function Get_Fields_Control(ByVal Container As Control, ByVal Table_Name As String, ByVal Id As Double, ByVal Database As String, ByVal Search_Children As Boolean) As Control()
         Dim Rs As New ADODB.Recordset
         Dim Found As New List(Of Control)
+        Dim Candidates As List(Of Control) = All_Controls(Container, Search_Children)
         If Query_Consult("SELECT `COLUMN_NAME` FROM `information_schema`.`COLUMNS` WHERE `TABLE_SCHEMA` = ? AND `TABLE_NAME` = ?", Rs, False, True, Database, Table_Name.Replace("`", "")) Then
             Do While Not Rs.EOF
                 Dim Column As String = Rs.Fields("COLUMN_NAME").Value.ToString
-                For Each Item As Control In All_Controls(Container, Search_Children)
+                For Each Item As Control In Candidates
                     If Item.Name.ToLower.EndsWith("_" & Column.ToLower) Then Found.Add(Item)
                 Next
                 Rs.MoveNext()

@@ -7,12 +7,6 @@ Namespace ADODB
     Public Class Connection
         Private _Connection As MySqlConnection
 
-        Public ReadOnly Property State As Integer
-            Get
-                Return If(_Connection IsNot Nothing AndAlso _Connection.State = Data.ConnectionState.Open, 1, 0)
-            End Get
-        End Property
-
         Public Sub Open(ByVal ConnectionString As String)
             _Connection = New MySqlConnection(ConnectionString)
             _Connection.Open()
