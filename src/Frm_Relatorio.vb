@@ -276,12 +276,13 @@ Public Class Frm_Relatorio
 
     ''' <summary>
     ''' KeyPreview is set in the designer, so the form sees keys before its controls. Ctrl with
-    ''' PageUp or PageDown is ignored here. PerformClick does nothing on a disabled button, so
-    ''' paging stops at either end.
+    ''' PageUp or PageDown is ignored here, and so is a key that the viewer itself has focus for:
+    ''' its PreviewKeyDown pages then. PerformClick does nothing on a disabled button, so paging
+    ''' stops at either end.
     ''' </summary>
     Private Sub Frm_Relatorio_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         With Me
-            If Not e.Control Then
+            If Not e.Control AndAlso Not .Crv_Report.Focused Then
                 If e.KeyCode = Keys.PageUp Then
                     .Tsp_Tools_Bars_Tsb_Navigation_Previous.PerformClick()
                 ElseIf e.KeyCode = Keys.PageDown Then
@@ -292,7 +293,8 @@ Public Class Frm_Relatorio
     End Sub
 
     ''' <summary>
-    ''' Unlike the form handler, this one does not check Ctrl.
+    ''' Pages only while the viewer itself has focus, which the form handler leaves to it. Unlike
+    ''' the form handler, this one does not check Ctrl.
     ''' </summary>
     Private Sub Crv_Report_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles Crv_Report.PreviewKeyDown
         With Me
