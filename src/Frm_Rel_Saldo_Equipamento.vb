@@ -732,6 +732,7 @@ Public Class Frm_Rel_Saldo_Equipamento
                             .MoveNext()
                         Loop
                     End If
+                    .Close()
                 End If
             End With
         End If
