@@ -131,6 +131,8 @@ Public Module mod_Impressao
             MessageBox.Show("Não foi possível encontrar o arquivo " & vNomeRelatorio & " para impressão do relatório!" & vbNewLine & _
                             "Entre em contato com a drarorix.", "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not frmReportView.Visible Then CryRpt.Close() : frmReportView.Dispose()
             'Finaliza o formulário de espera.
             wait.Close()
             wait = Nothing
@@ -197,6 +199,8 @@ Public Module mod_Impressao
             MessageBox.Show("Não foi possível encontrar o arquivo " & vNomeRelatorio & " para impressão do relatório!" & vbNewLine & _
                             "Entre em contato com a drarorix.", "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not frmReportView.Visible Then CryRpt.Close() : frmReportView.Dispose()
         End Try
 
     End Sub
@@ -319,6 +323,8 @@ Public Module mod_Impressao
             MessageBox.Show("Não foi possível encontrar o arquivo " & Report_Name & " para impressão do relatório!" & vbNewLine & _
                             "Entre em contato com a drarorix.", "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not Form_Report.Visible Then Cry_Rpt.Close() : Form_Report.Dispose()
             'Finaliza o formulário de espera.
             tela_espera.Close()
             tela_espera = Nothing
@@ -446,6 +452,8 @@ Public Module mod_Impressao
             MessageBox.Show("Não foi possível encontrar o arquivo " & Report_Name & " para impressão do relatório!" & vbNewLine & _
                             "Entre em contato com a drarorix.", "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not Form_Report.Visible Then Cry_Rpt.Close() : Form_Report.Dispose()
             'Finaliza o formulário de espera.
             tela_espera.Close()
             tela_espera = Nothing
@@ -538,9 +546,11 @@ Public Module mod_Impressao
 
                 For i As Integer = 0 To iTables
                     rs_sub_tables(i) = New Recordset
+                    'coluna chave da sub tabela; sem ela, id_ e o nome da tabela principal
+                    Dim Key_Column As String = If(i <= vcol_Sub_Tables.GetUpperBound(0) AndAlso vcol_Sub_Tables(i).Length > 0, vcol_Sub_Tables(i), "id_" & Table_Name.Replace("`", ""))
                     'SELECIONA os dados
                     Sql = "SELECT * " & _
-                          "FROM `" & Schema_Name.Replace("`", "") & "`.`" & vSub_Tables(i).Replace("`", "") & "`" & IIf(Criterion.Trim.Length > 0, " WHERE " & Criterion.Replace("id", vcol_Sub_Tables(i)), "")
+                          "FROM `" & Schema_Name.Replace("`", "") & "`.`" & vSub_Tables(i).Replace("`", "") & "`" & IIf(Criterion.Trim.Length > 0, " WHERE " & Text.RegularExpressions.Regex.Replace(Criterion, "\bid\b", Key_Column), "")
 
                     If Query_Consult(Sql, rs_sub_tables(i), True, True) Then
                         With rs_sub_tables(i)
@@ -560,6 +570,7 @@ Public Module mod_Impressao
 
 
                 If Bl_Prenchimento Then
+                    Titulo_Principal = Get_Titulo_Cabecalho(Table_Name, Schema_Name)
                     With cry_rpt
                         If .PrintOptions.PaperOrientation = CrystalDecisions.Shared.PaperOrientation.Portrait Then
                             .Subreports("padrao_cab_retrato.rpt").SetDataSource(Get_Report_Header(Titulo_Principal, sub_Titulo, ""))
@@ -582,6 +593,8 @@ Public Module mod_Impressao
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not form_report.Visible Then cry_rpt.Close() : form_report.Dispose()
             'Finaliza o formulário de espera.
             tela_espera.Close()
             tela_espera = Nothing
@@ -692,6 +705,7 @@ Public Module mod_Impressao
                 End If
 
                 If Bl_Prenchimento Then
+                    Titulo_Principal = Get_Titulo_Cabecalho(Table_Name, Schema_Name)
                     With cry_rpt
                         If .PrintOptions.PaperOrientation = CrystalDecisions.Shared.PaperOrientation.Portrait Then
                             .Subreports("padrao_cab_retrato.rpt").SetDataSource(Get_Report_Header(Titulo_Principal, sub_Titulo, ""))
@@ -715,6 +729,8 @@ Public Module mod_Impressao
             MessageBox.Show("Não foi possível encontrar o arquivo " & Report_Name & " para impressão do relatório!" & vbNewLine & _
                             "Entre em contato com a drarorix.", "Arquivo", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            'Sem relatório apresentado, libera o relatório carregado e o formulário.
+            If Not form_report.Visible Then cry_rpt.Close() : form_report.Dispose()
             'Finaliza o formulário de espera.
             tela_espera.Close()
             tela_espera = Nothing

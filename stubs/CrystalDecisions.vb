@@ -81,6 +81,12 @@ Namespace CrystalDecisions.CrystalReports.Engine
             If Database.Tables.Count = 0 Then Database.Tables.Add(New Table(IO.Path.GetFileNameWithoutExtension(Path)))
         End Sub
 
+        ''' <summary>Lets go of the loaded report: its data tables and sub-reports.</summary>
+        Public Sub Close()
+            Database.Tables.Clear()
+            Subreports.Clear()
+        End Sub
+
         ''' <summary>Fills the first data table with a copy of the rows.</summary>
         Public Sub SetDataSource(ByVal Data_Source As Object)
             Database.Tables(0).SetDataSource(Data_Source)

@@ -265,11 +265,16 @@ Public Class Report_Tests
     Public Sub Project_Report_Fills_The_Main_And_Sub_Tables()
         Two_Pats()
         Dim Owner As Form = New_Owner()
-        Dim Report As Frm_Relatorio = Shown_Viewer(Answer_Modals(Sub() Print_Prj(Owner, BD_Falcon, "pat", "`id` = 5", "pat_det", "id_pat")))
-        Assert.Equal("Rel_Pat.rpt", Report.CryRpt.Name)
-        Dim Text As String = Page_Text(Report)
-        Assert.InRange(Text.IndexOf("Pat cinco"), 0, Text.IndexOf("Detalhe cinco"))
-        Assert.DoesNotContain("seis", Text)
+        ' Without a key column the sub table is keyed by id_ and the main table's name.
+        For Each Key_Columns As String In {"id_pat", ""}
+            Dim Report As Frm_Relatorio = Shown_Viewer(Answer_Modals(Sub() Print_Prj(Owner, BD_Falcon, "pat", "`id` = 5", "pat_det", Key_Columns)))
+            Assert.Equal("Rel_Pat.rpt", Report.CryRpt.Name)
+            Dim Text As String = Page_Text(Report)
+            Assert.InRange(Text.IndexOf("Pat cinco"), 0, Text.IndexOf("Detalhe cinco"))
+            Assert.DoesNotContain("seis", Text)
+            Report.Close()
+            Pump()
+        Next
     End Sub
 
     <Fact>
