@@ -231,38 +231,36 @@ Public Class Frm_Relatorio
 
     Private Sub Export(ByVal CdsEft_Format As CrystalDecisions.Shared.ExportFormatType)
         Dim Frm_Wait As New Frm_Aguarde
-        Dim Cdsoe_Etapa As CrystalDecisions.Shared.ExportOptions
-        Dim Cdsddo_stinationOpts As New CrystalDecisions.Shared.DiskFileDestinationOptions
-        Dim Cdseo_ormatOpts As New CrystalDecisions.Shared.ExcelFormatOptions
-        Dim Cdsprw_ormatOpts As New CrystalDecisions.Shared.PdfRtfWordFormatOptions
+        Dim Cdsddo_DestinationOpts As New CrystalDecisions.Shared.DiskFileDestinationOptions
+        Dim Cdseo_FormatOpts As New CrystalDecisions.Shared.ExcelFormatOptions
+        Dim Cdsprw_FormatOpts As New CrystalDecisions.Shared.PdfRtfWordFormatOptions
         ' Any result other than Cancel goes on to export.
         If Sfd_PathFile.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             Frm_Wait.Show(Me)
             Try
-                With Cdsddo_stinationOpts
+                With Cdsddo_DestinationOpts
                     .DiskFileName = Sfd_PathFile.FileName
                 End With
-                Cdsoe_Etapa = CryRpt.ExportOptions
-                With Cdsoe_Etapa
+                With CryRpt.ExportOptions
                     .ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
                     .ExportFormatType = CdsEft_Format
-                    .DestinationOptions = Cdsddo_stinationOpts
+                    .DestinationOptions = Cdsddo_DestinationOpts
                     Select Case CdsEft_Format
                         ' Both Excel variants use default Excel options. Every other format
                         ' reaching here uses the PDF options.
                         Case CrystalDecisions.Shared.ExportFormatType.Excel, CrystalDecisions.Shared.ExportFormatType.ExcelRecord
-                            .FormatOptions = Cdseo_ormatOpts
+                            .FormatOptions = Cdseo_FormatOpts
                         Case Else
-                            .FormatOptions = Cdsprw_ormatOpts
+                            .FormatOptions = Cdsprw_FormatOpts
                     End Select
                 End With
                 CryRpt.Export()
                 ' The wait window is closed before the result message so it does not stay behind
                 ' the message box.
-                If CType(Frm_Wait, Control).Visible Then Frm_Wait.Close()
+                If Frm_Wait.Visible Then Frm_Wait.Close()
                 MessageBox.Show("Exportação concluída.", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
-                If CType(Frm_Wait, Control).Visible Then Frm_Wait.Close()
+                If Frm_Wait.Visible Then Frm_Wait.Close()
                 MessageBox.Show("Erro: " & ex.Message.ToString, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
             Crv_Report.Select()
