@@ -1,4 +1,4 @@
-''' <summary>Jobs 1-8: the equipment balance screen and its movements form.</summary>
+''' <summary>The equipment balance screen and its movements form.</summary>
 <Collection("ui")>
 Public Class Balance_Tests
     Implements IDisposable

@@ -1,4 +1,4 @@
-''' <summary>Job 23: the transformer load table.</summary>
+''' <summary>The transformer load table.</summary>
 <Collection("ui")>
 Public Class Load_Table_Tests
 

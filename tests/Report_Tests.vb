@@ -1,7 +1,7 @@
 Imports CrystalDecisions.Windows.Forms
 Imports CrystalDecisions.CrystalReports.Engine
 
-''' <summary>Jobs 9-22: the print Subs of Mod_Impressao and the report viewer.</summary>
+''' <summary>The print Subs of Mod_Impressao and the report viewer.</summary>
 <Collection("ui")>
 Public Class Report_Tests
     Implements IDisposable
